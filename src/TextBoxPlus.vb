@@ -75,7 +75,7 @@ Public Class TextBoxPlus
     End Property
 
     <Category("Plus"), _
-    Description("Indicates wheter or not toraise events on invalid data. Only works with: EmailAddress and Date Input Types")> _
+    Description("Indicates whether the minus sign is permitted with Numeric Input Type")> _
     Public Property AllowN() As Boolean
         Get
             Return Negatif
