@@ -238,7 +238,7 @@ Public Class TextBoxPlus
     Private Function Emailvld() As Boolean
 
         kata = Me.Text
-        Dim j As Object = 0
+        Dim j As Integer = 0
         Dim i, k As Integer
         Dim flag As Boolean = False
 
