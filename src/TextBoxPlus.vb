@@ -184,7 +184,7 @@ Public Class TextBoxPlus
                     Else
                         ' Empty text becomes "0." so the value never starts with a bare point.
                         If letak = 0 Or (kata.StartsWith(".") And letak = 1) Then
-                            Text = "0" & "."
+                            Text = "0."
                             SelectionStart = letak + 2
                             e.Handled = True
 
