@@ -106,7 +106,7 @@ Public Class TextBoxPlus
     ''' <summary>
     ''' True only for '0' to '9'. Any other character falls off the end and returns False.
     ''' </summary>
-    Private Function c_huruf(ByVal alfa As String) As Boolean
+    Private Function IsDigit(ByVal alfa As String) As Boolean
 
         If Asc(alfa) >= 48 And Asc(alfa) <= 57 Then
             Return True
@@ -139,7 +139,7 @@ Public Class TextBoxPlus
 
     Private Sub TextBoxPlus_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles MyBase.KeyPress
         If tipe = TextBoxPlus.TipeInputan.huruf Then
-            If c_huruf(e.KeyChar) Then
+            If IsDigit(e.KeyChar) Then
                 e.Handled = True
 
             End If
